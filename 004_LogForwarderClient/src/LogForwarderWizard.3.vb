@@ -8,6 +8,7 @@ Imports Infragistics.Win.UltraWinTree
 Imports Infragistics.Win.UltraWinGrid
 Imports Configuration  'my Configuration Library Project
 Imports SolarWinds.Eventing.Eventing6
+Imports Eventing = SolarWinds.Eventing
 
 Partial Public Class LogForwarderWizard
     Inherits System.Windows.Forms.Form
@@ -17,7 +18,7 @@ Partial Public Class LogForwarderWizard
     Private WithEvents TaskCategoriesBackgroundWorker As BackgroundWorker
 
     Private Sub butNext_Click(ByVal sender As System.Object, _
-                              ByVal e As System.EventArgs)
+                              ByVal e As System.EventArgs) Handles butNext.Click
 
         Dim newTab As Integer
 
@@ -101,7 +102,7 @@ Partial Public Class LogForwarderWizard
         If oVer.Platform >= PlatformID.Win32NT AndAlso oVer.Version.Major >= 6 Then
             ' The filter "*" matches every event in the channel.
             Dim Filter As String = "*"
-            Dim qh As IntPtr = Events.Query(IntPtr.Zero, Channel, Filter, _
+            Dim qh As IntPtr = Eventing.Eventing6.Events.Query(IntPtr.Zero, Channel, Filter, _
                               QueryFlags.EvtQueryChannelPath Or QueryFlags.EvtQueryForwardDirection)
             If qh = IntPtr.Zero Then
                 Dim lastError As New Win32Exception(Marshal.GetLastWin32Error)
@@ -115,7 +116,7 @@ Partial Public Class LogForwarderWizard
                 ' Each call asks for one event with a 5000 ms timeout. The loop ends when Next
                 ' returns False, either at the end of the results or on an error, which is checked
                 ' after the loop.
-                Do While Events.Next(eventQueryHandle.Handle, 1, eventHandles, 5000, 0, iHandles)
+                Do While Eventing.Eventing6.Events.Next(eventQueryHandle.Handle, 1, eventHandles, 5000, 0, iHandles)
                     For Each handle As IntPtr In eventHandles
                         Dim seh As New SafeEventHandle(handle)
                         Dim itemStr As String = FormatEventSourceAsText(seh)
@@ -155,7 +156,7 @@ Partial Public Class LogForwarderWizard
         ' fall back to the classic EventLog classes below.
         If oVer.Platform >= PlatformID.Win32NT AndAlso oVer.Version.Major >= 6 Then
             Dim Filter As String = "*"
-            Dim qh As IntPtr = Events.Query(IntPtr.Zero, Channel, Filter, _
+            Dim qh As IntPtr = Eventing.Eventing6.Events.Query(IntPtr.Zero, Channel, Filter, _
                               QueryFlags.EvtQueryChannelPath Or QueryFlags.EvtQueryForwardDirection)
             If qh = IntPtr.Zero Then
                 Dim lastError As New Win32Exception(Marshal.GetLastWin32Error)
@@ -173,7 +174,7 @@ Partial Public Class LogForwarderWizard
 
                 ' Each call asks for one event with a 5000 ms timeout. The loop ends when Next
                 ' returns False, which is checked after the loop.
-                Do While Events.Next(eventQueryHandle.Handle, 1, eventHandles, 5000, 0, iHandles)
+                Do While Eventing.Eventing6.Events.Next(eventQueryHandle.Handle, 1, eventHandles, 5000, 0, iHandles)
                     For Each handle As IntPtr In eventHandles
                         Dim seh As New SafeEventHandle(handle)
                         ' An event that fails to render or parse is skipped, so one bad record
@@ -242,7 +243,7 @@ Partial Public Class LogForwarderWizard
 
     End Function
 
-    Private Sub EventSourcesTree_AfterCheck(ByVal sender As Object, ByVal e As NodeEventArgs)
+    Private Sub EventSourcesTree_AfterCheck(ByVal sender As Object, ByVal e As NodeEventArgs) Handles EventSourcesTree.AfterCheck
 
         ' One flag guards both trees. Changes to child and parent check states would otherwise
         ' raise AfterCheck again for each node touched.
@@ -273,10 +274,10 @@ Partial Public Class LogForwarderWizard
 
     End Sub
 
-    Private Sub EventSources_ClosedUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EventSources_ClosedUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles EventSources.ClosedUp
     End Sub
 
-    Private Sub TaskCategory_ClosedUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TaskCategory_ClosedUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles TaskCategory.ClosedUp
     End Sub
 
     Private Sub AsyncPreviewUpdate()
@@ -314,7 +315,7 @@ Partial Public Class LogForwarderWizard
 
 #Region "Event Sources"
 
-    Private Sub EventSources_DroppingDown(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub EventSources_DroppingDown(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles EventSources.DroppingDown
 
         'the call to EnumEventSource is expensive, so user experience is affected
         'as the funciton is called multiple times, by adding/removing, expanding/colapsing, and showing the tree.
@@ -434,7 +435,7 @@ Partial Public Class LogForwarderWizard
 
 #Region "Task Categories"
 
-    Private Sub TaskCategory_DroppingDown(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub TaskCategory_DroppingDown(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TaskCategory.DroppingDown
 
         'the call to EnumTaskCateogry is expensive, so user experience is affected
         'as the funciton is called multiple times, by adding/removing, expanding/colapsing, and showing the tree.
@@ -528,7 +529,7 @@ Partial Public Class LogForwarderWizard
 
 #End Region
 
-    Private Sub TaskCategoryTree_AfterCheck(ByVal sender As Object, ByVal e As NodeEventArgs)
+    Private Sub TaskCategoryTree_AfterCheck(ByVal sender As Object, ByVal e As NodeEventArgs) Handles TaskCategoryTree.AfterCheck
 
         ' One flag guards both trees. Changes to child and parent check states would otherwise
         ' raise AfterCheck again for each node touched.
@@ -560,7 +561,7 @@ Partial Public Class LogForwarderWizard
 
 #Region "Async Preview Refresher"
 
-    Private Sub PreviewBackgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub PreviewBackgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles PreviewBackgroundWorker.DoWork
 
         'sender is the control that started this thread.
 
@@ -570,7 +571,7 @@ Partial Public Class LogForwarderWizard
 
     End Sub
 
-    Private Sub PreviewBackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub PreviewBackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles PreviewBackgroundWorker.RunWorkerCompleted
 
         ' Static, so the last result table is kept between completions.
         Static DT As New DataTable

@@ -64,7 +64,7 @@ Partial Public Class LogForwarderWizard
                 Dim path As String = curChannel
                 ' Zero means the query failed. The error is shown and this channel is skipped,
                 ' while the remaining channels are still read.
-                Dim rh As IntPtr = Events.Query(IntPtr.Zero, path, query, queryOptions)
+                Dim rh As IntPtr = Eventing.Eventing6.Events.Query(IntPtr.Zero, path, query, queryOptions)
                 If rh = IntPtr.Zero Then
                     ' If the query failed output the last error and return.
                     Dim oneEx As New System.ComponentModel.Win32Exception(Marshal.GetLastWin32Error())
@@ -78,7 +78,7 @@ Partial Public Class LogForwarderWizard
                 Dim returned As Integer = 0
 
                 ' Process each event log record.
-                While Events.Next(renderHandle.Handle, 1, eventHandles, 5000, 0, returned)
+                While Eventing.Eventing6.Events.Next(renderHandle.Handle, 1, eventHandles, 5000, 0, returned)
                     ' Cancellation is checked for each record. Returning Nothing with e.Cancel set
                     ' means no partial table is handed back.
                     For Each h As IntPtr In eventHandles
@@ -554,7 +554,7 @@ Partial Public Class LogForwarderWizard
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub Preview_InitializeLayout(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs)
+    Private Sub Preview_InitializeLayout(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles Preview.InitializeLayout
         ' For example, en-US gives "M/d/yyyy h:mm:ss tt". Column 1 is Date and Time.
         Dim dateTimeFormat As String = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern & " " & Globalization.CultureInfo.CurrentCulture.DateTimeFormat.LongTimePattern
 
@@ -661,7 +661,7 @@ Partial Public Class LogForwarderWizard
     ''' <remarks>
     ''' Bug Fix: PTS 18797 2008.03.13
     ''' </remarks>
-    Private Sub Preview_InitializeRow(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs)
+    Private Sub Preview_InitializeRow(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs) Handles Preview.InitializeRow
         Try
             ' Image numbers are positions in the image list of the Type column and must stay in
             ' step with that list. The Catch leaves a cell without an image rather than failing
@@ -685,11 +685,11 @@ Partial Public Class LogForwarderWizard
 
     End Sub
 
-    Private Sub Refresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Refresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshPreview.Click
         AsyncPreviewUpdate()
     End Sub
 
-    Private Sub evtError_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub evtError_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles evtError.CheckedChanged
         ' Changes fired before the subscription exists are ignored.
         If _subs Is Nothing Then Exit Sub
         If Not evtError.Checked Then
@@ -701,7 +701,7 @@ Partial Public Class LogForwarderWizard
         End If
     End Sub
 
-    Private Sub evtWarning_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub evtWarning_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles evtWarning.CheckedChanged
         If _subs Is Nothing Then Exit Sub
         If Not evtWarning.Checked Then
             If (_subs.types.Contains(2)) Then _subs.types.Remove(2)
@@ -710,7 +710,7 @@ Partial Public Class LogForwarderWizard
         End If
     End Sub
 
-    Private Sub evtInformation_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub evtInformation_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles evtInformation.CheckedChanged
         If _subs Is Nothing Then Exit Sub
         If Not evtInformation.Checked Then
             If (_subs.types.Contains(4)) Then _subs.types.Remove(4)
@@ -719,7 +719,7 @@ Partial Public Class LogForwarderWizard
         End If
     End Sub
 
-    Private Sub evtAuditSuccess_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub evtAuditSuccess_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles evtAuditSuccess.CheckedChanged
         If _subs Is Nothing Then Exit Sub
         If Not evtAuditSuccess.Checked Then
             If (_subs.types.Contains(8)) Then _subs.types.Remove(8)
@@ -728,7 +728,7 @@ Partial Public Class LogForwarderWizard
         End If
     End Sub
 
-    Private Sub evtAuditFailure_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub evtAuditFailure_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles evtAuditFailure.CheckedChanged
         If _subs Is Nothing Then Exit Sub
         If Not evtAuditFailure.Checked Then
             If (_subs.types.Contains(16)) Then _subs.types.Remove(16)
@@ -737,7 +737,7 @@ Partial Public Class LogForwarderWizard
         End If
     End Sub
 
-    Private Sub EventIDs_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub EventIDs_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles EventIDs.Validating
         ' The list is rebuilt from the text on every validation. Blank text leaves it empty, which
         ' turns the ID filter off.
         _subs.eventIDs = New List(Of String)
@@ -750,13 +750,13 @@ Partial Public Class LogForwarderWizard
         End If
     End Sub
 
-    Private Sub EventSourcesBackgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub EventSourcesBackgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles EventSourcesBackgroundWorker.DoWork
         Dim worker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
 
         LoadEventSources(worker, e)
     End Sub
 
-    Private Sub EventSourcesBackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub EventSourcesBackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles EventSourcesBackgroundWorker.RunWorkerCompleted
         ' This stays true while checks are changed from code, and is reset before the selection is
         ' read back.
         mCheckStateInProc = True
@@ -805,13 +805,13 @@ Partial Public Class LogForwarderWizard
         bEventSourceChannelChange = False
     End Sub
 
-    Private Sub TaskCategoriesBackgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub TaskCategoriesBackgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles TaskCategoriesBackgroundWorker.DoWork
         Dim worker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
 
         LoadTaskCategories(worker, e)
     End Sub
 
-    Private Sub TaskCategoriesBackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub TaskCategoriesBackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles TaskCategoriesBackgroundWorker.RunWorkerCompleted
         mCheckStateInProc = True
 
         Dim root As UltraTreeNode
@@ -857,7 +857,7 @@ Partial Public Class LogForwarderWizard
         bTaskCategoryChannelChange = False
     End Sub
 
-    Private Sub SyslogFacility_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SyslogFacility_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SyslogFacility.ValueChanged
         If (_subs Is Nothing) Then Exit Sub
 
         ' The facility is stored as the integer value of the selected item.

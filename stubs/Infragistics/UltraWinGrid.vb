@@ -115,11 +115,21 @@ Namespace UltraWinGrid
         End Property
     End Class
 
+    Public Class ColumnsCollection
+        Inherits List(Of UltraGridColumn)
+
+        Public Overloads Sub AddRange(ByVal columns() As Object)
+            For Each column As UltraGridColumn In columns
+                Add(column)
+            Next
+        End Sub
+    End Class
+
     Public Class UltraGridBand
         Public Sub New(ByVal key As String, ByVal parentIndex As Integer)
         End Sub
 
-        Public ReadOnly Property Columns As New List(Of UltraGridColumn)
+        Public ReadOnly Property Columns As New ColumnsCollection
     End Class
 
     Public Class GroupByBox
