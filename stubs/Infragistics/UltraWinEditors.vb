@@ -1,3 +1,5 @@
+' Part of the stand-in for the Infragistics Windows Forms controls (see Win.vb).
+
 Namespace UltraWinEditors
 
     Public Class ValueListItem
