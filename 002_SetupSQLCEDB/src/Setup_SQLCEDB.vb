@@ -29,6 +29,7 @@ Public Class Setup_SQLCEDB
 #End Region
 
   Public Overrides Sub Install(ByVal savedState As IDictionary)
+    Dim cn As SqlCeConnection = Nothing
     Try
       Dim DBPath As String = Context.Parameters("DBPath")
       Dim AdminLogin As String = Context.Parameters("AdminLogin")
@@ -60,7 +61,7 @@ Public Class Setup_SQLCEDB
                     "Max Database Size=4091; " & _
                     "Persist Security Info=False;"
 
-      Dim cn As SqlCeConnection = New SqlCeConnection(ConnectionString)
+      cn = New SqlCeConnection(ConnectionString)
       cn.Open()
 
       Dim cmd As SqlCeCommand
@@ -86,7 +87,7 @@ Public Class Setup_SQLCEDB
         Throw New InstallException("Could not obtain System.CurrentVersion from system database." & vbCrLf & vbCrLf & ex.Message)
       End Try
 
-      If InstallVersion > SystemCurrentVersion Then
+      If New Version(InstallVersion) > New Version(SystemCurrentVersion) Then
 
         Dim tx As SqlCeTransaction = Nothing
 
@@ -130,6 +131,8 @@ Public Class Setup_SQLCEDB
       MyBase.Install(savedState)
     Catch ex As Exception
       Throw New InstallException("There was a problem setting up the System database." & vbCrLf & vbCrLf & ex.Message)
+    Finally
+      If Not cn Is Nothing Then cn.Close()
     End Try
 
   End Sub

@@ -44,14 +44,16 @@ Public Class SetupSQLCEDBTests
         Assert.Equal(1L, Query(dir, "SELECT COUNT(*) FROM sqlite_master WHERE name = 'WebSettings'"))
     End Sub
 
-    <Fact>
-    Public Sub InstallLeavesANewerDatabaseAsItIs()
-        Dim dir As String = NewDatabase("2.0.0.0")
+    <Theory>
+    <InlineData("2.0.0.0", "1.2.3", "2.0.0.0", 0L)>
+    <InlineData("1.9.0.0", "1.10.3", "1.10.0.3", 1L)>
+    Public Sub InstallUpgradesOnlyADatabaseOfAnOlderVersionByNumber(ByVal stored As String, ByVal version As String, ByVal expected As String, ByVal webSettingsTables As Long)
+        Dim dir As String = NewDatabase(stored)
 
-        Install(dir, "1.2.3")
+        Install(dir, version)
 
-        Assert.Equal("2.0.0.0", Query(dir, "SELECT CurrentVersion FROM [System]"))
-        Assert.Equal(0L, Query(dir, "SELECT COUNT(*) FROM sqlite_master WHERE name = 'WebSettings'"))
+        Assert.Equal(expected, Query(dir, "SELECT CurrentVersion FROM [System]"))
+        Assert.Equal(webSettingsTables, Query(dir, "SELECT COUNT(*) FROM sqlite_master WHERE name = 'WebSettings'"))
     End Sub
 
     <Fact>
