@@ -81,9 +81,8 @@ Partial Public Class LogForwarderWizard
                 If oVer.Platform >= PlatformID.Win32NT AndAlso oVer.Version.Major >= 6 Then
                     Dim Err As String = String.Empty
                     If Not ValidateEventing6Query(_subs, Err) Then
-                        ' An invalid query pulls the target back by one tab. In the one-step cases
-                        ' this keeps the current tab selected, and the error is shown.
-                        newTab -= 1
+                        ' An invalid query keeps the current tab selected, and the error is shown.
+                        newTab = Me.WizTabControl.SelectedTab.Index
                         MsgBox(Err, MsgBoxStyle.Critical, "Invalid subscription error.")
                     End If
                 End If
@@ -120,6 +119,7 @@ Partial Public Class LogForwarderWizard
                     For Each handle As IntPtr In eventHandles
                         Dim seh As New SafeEventHandle(handle)
                         Dim itemStr As String = FormatEventSourceAsText(seh)
+                        seh.Dispose()
                         ' Contains makes the deduplication a linear search per event, so large
                         ' logs cost quadratic time here.
                         If Not ret.Contains(itemStr) Then ret.Add(itemStr)
@@ -132,6 +132,8 @@ Partial Public Class LogForwarderWizard
                     Dim lastError As New Win32Exception(Marshal.GetLastWin32Error)
                     MsgBox(String.Format("Failed to read next event. Error: {0}, {1}.", Marshal.GetLastWin32Error.ToString(), lastError.Message))
                 End If
+                ' Closed only now, since closing sets the last error read above.
+                eventQueryHandle.Dispose()
             End If
         Else
             ' The log is matched by its exact name. An unknown channel returns an empty list.
@@ -190,6 +192,7 @@ Partial Public Class LogForwarderWizard
                             End If
                         Catch ex As Exception
                         End Try
+                        seh.Dispose()
                     Next
                 Loop
 
@@ -199,6 +202,8 @@ Partial Public Class LogForwarderWizard
                     Dim lastError As New Win32Exception(Marshal.GetLastWin32Error)
                     MsgBox(String.Format("Failed to read next event. Error: {0}, {1}.", Marshal.GetLastWin32Error.ToString(), lastError.Message))
                 End If
+                ' Closed only now, since closing sets the last error read above.
+                eventQueryHandle.Dispose()
             End If
         Else
             ' The log is matched by its exact name. An unknown channel returns an empty list.
@@ -365,13 +370,15 @@ Partial Public Class LogForwarderWizard
 
     Private Sub LoadEventSources(ByVal worker As BackgroundWorker, ByVal e As DoWorkEventArgs)
 
-        Dim SelChanNodes As UltraTreeNode = Me.EventSourcesTree.Nodes(0)
+        ' This runs on the worker thread, so the trees are read and changed through Invoke, on the
+        ' thread that owns them.
+        Dim SelChanNodes As UltraTreeNode = Me.Invoke(New Func(Of UltraTreeNode)(Function() Me.EventSourcesTree.Nodes(0)))
         ' The old children are removed first, so sources from deselected channels do not linger.
-        SelChanNodes.Nodes.Clear()
+        Me.Invoke(New MethodInvoker(Sub() SelChanNodes.Nodes.Clear()))
 
         Dim sourceItems As List(Of String) = Nothing
         Dim sources As New List(Of String)
-        Dim selChans As List(Of String) = GetSelectedPaths(Me.ChannelTree, Me.ChannelTree.Nodes(0))
+        Dim selChans As List(Of String) = Me.Invoke(New Func(Of List(Of String))(Function() GetSelectedPaths(Me.ChannelTree, Me.ChannelTree.Nodes(0))))
 
         If selChans.Count > 0 Then
             For Each s As String In selChans
@@ -392,9 +399,11 @@ Partial Public Class LogForwarderWizard
                     Exit Sub  'cancellation will dispose thread
                 End If
                 ' The node key is the text itself, so a source found in two channels appears once.
-                If Not SelChanNodes.Nodes.Exists(v) Then
-                    Dim n As UltraTreeNode = SelChanNodes.Nodes.Add(v, v)
-                End If
+                Me.Invoke(New MethodInvoker(Sub()
+                                                If Not SelChanNodes.Nodes.Exists(v) Then
+                                                    Dim n As UltraTreeNode = SelChanNodes.Nodes.Add(v, v)
+                                                End If
+                                            End Sub))
             Next
         End If
 
@@ -485,14 +494,15 @@ Partial Public Class LogForwarderWizard
 
     Private Sub LoadTaskCategories(ByVal worker As BackgroundWorker, ByVal e As DoWorkEventArgs)
 
-        Dim SelChanNodes As UltraTreeNode = Me.TaskCategoryTree.Nodes(0)
+        ' As for the sources, the trees are read and changed through Invoke.
+        Dim SelChanNodes As UltraTreeNode = Me.Invoke(New Func(Of UltraTreeNode)(Function() Me.TaskCategoryTree.Nodes(0)))
         ' The old children are removed first, so categories from deselected channels do not
         ' linger.
-        SelChanNodes.Nodes.Clear()
+        Me.Invoke(New MethodInvoker(Sub() SelChanNodes.Nodes.Clear()))
 
         Dim catItems As List(Of String) = Nothing
         Dim cats As New List(Of String)
-        Dim selChans As List(Of String) = GetSelectedPaths(Me.ChannelTree, Me.ChannelTree.Nodes(0))
+        Dim selChans As List(Of String) = Me.Invoke(New Func(Of List(Of String))(Function() GetSelectedPaths(Me.ChannelTree, Me.ChannelTree.Nodes(0))))
 
         If selChans.Count > 0 Then
             For Each s As String In selChans
@@ -518,9 +528,11 @@ Partial Public Class LogForwarderWizard
 
                 ' The node key is the text itself, so a category found in two channels appears
                 ' once.
-                If Not SelChanNodes.Nodes.Exists(v) Then
-                    Dim n As UltraTreeNode = SelChanNodes.Nodes.Add(v, v)
-                End If
+                Me.Invoke(New MethodInvoker(Sub()
+                                                If Not SelChanNodes.Nodes.Exists(v) Then
+                                                    Dim n As UltraTreeNode = SelChanNodes.Nodes.Add(v, v)
+                                                End If
+                                            End Sub))
 
             Next
         End If
@@ -606,9 +618,12 @@ Partial Public Class LogForwarderWizard
                 Me.Preview.Enabled = True
                 Me.Swizzle.Visible = False
             Catch ex As Exception
-                ' On any layout error the grid is still re-enabled and the busy image hidden.
+                ' On any error the grid is still re-enabled and the busy image hidden, and the
+                ' count shows the error, the preview's own where it failed.
                 Me.Preview.Enabled = True
                 Me.Swizzle.Visible = False
+                Me.Preview.Text = Nothing
+                Me.EventCount.Text = If(e.Error, ex).Message
             End Try
         End If
 

@@ -172,6 +172,7 @@ Partial Public Class LogForwarderWizard
                             'do nothing, don't add the problematic event
                             'and go on with the next entry
                         End Try
+                        eventHandle.Dispose()
                     Next h
                 End While
 
@@ -184,6 +185,8 @@ Partial Public Class LogForwarderWizard
                     ' are normal; any other error is reported, and the next channel is still read.
                     MsgBox(String.Format("Failed to read next event. Error: {0}, {1}.", Marshal.GetLastWin32Error().ToString(), oneEx.Message))
                 End If
+                ' Closed only now, since closing sets the last error read above.
+                renderHandle.Dispose()
             Next curChannel
         Else
             'Legacy
@@ -568,6 +571,15 @@ Partial Public Class LogForwarderWizard
     ''' <returns>A numeric value which can be used to filter on V6 event types</returns>
     ''' <remarks></remarks>
     Private Function MapV6EventTypeToV5(ByVal v6EventType As Integer, ByVal Keywords As String) As Integer
+        ' An audit event, told by its keywords as in the Type column, is type 8 or 16 where that
+        ' type is ticked. Otherwise its level decides, so audit types stored as type 4 with audit
+        ' keywords (as Load converts them) still match.
+        Select Case LookupE6EventType(v6EventType, Keywords)
+            Case "Audit Success"
+                If _subs.types.Contains(8) Then Return 8
+            Case "Audit Failure"
+                If _subs.types.Contains(16) Then Return 16
+        End Select
         Select Case v6EventType
             Case 1, 2
                 'error & critical

@@ -31,9 +31,15 @@ Module StructuredQueryHelper
                 sbWholeQuery.Append(StructuredQueryHelper.GetNonProvidersQuery(subs))
 
                 sbQueryList.Append("<Select Path=""" & channel & """>")
-                sbQueryList.Append("*[System[")
-                sbQueryList.Append(sbWholeQuery)
-                sbQueryList.Append("]]")
+                ' With no conditions at all, "*" selects every event; an empty System[] is not a
+                ' valid query.
+                If sbWholeQuery.Length > 0 Then
+                    sbQueryList.Append("*[System[")
+                    sbQueryList.Append(sbWholeQuery)
+                    sbQueryList.Append("]]")
+                Else
+                    sbQueryList.Append("*")
+                End If
                 sbQueryList.Append("</Select>")
 
                 sbSuppressionQuery = New StringBuilder

@@ -8,13 +8,18 @@ Public Class SyslogServerProperties
 
     Public Sub New()
         MyBase.New()
-        ' These are process-wide events, and nothing here detaches the handlers.
+        ' These are process-wide events; the handlers are detached when the form is disposed.
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledExceptionHandler
         AddHandler System.Windows.Forms.Application.ThreadException, AddressOf UnhandledThreadHandler
         InitializeComponent()
     End Sub
 
 #Region "Unhandled Exception Related Code"
+
+    Private Sub SyslogServerProperties_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledExceptionHandler
+        RemoveHandler System.Windows.Forms.Application.ThreadException, AddressOf UnhandledThreadHandler
+    End Sub
 
     ''' <summary>
     ''' End stops the whole process after the error dialog, so nothing runs after this handler.
@@ -62,6 +67,11 @@ Public Class SyslogServerProperties
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         If Me.Validate Then
             '  save changes
+            ' The list entry held under the old name takes the new name only now, on OK.
+            Dim currentServer As SyslogServer = Me.GetSyslogServer(Me._syslogServer.serverName)
+            If currentServer IsNot Nothing Then
+                currentServer.serverName = Me.ServerName.Text
+            End If
             Me._syslogServer.serverName = Me.ServerName.Text
             Me._syslogServer.IPAddress = Me.IPAddress.Text
             ' CInt throws on non-numeric text. txtPort_Validating rejects such text when the port
@@ -93,11 +103,12 @@ Public Class SyslogServerProperties
             Dim patternIPv6 As String = "((?:[0-9a-fA-F]{1,4}:){7}[0-9a-fA-F]{1,4})"
             Dim patternIPv6_ipv4Compatable As String = "(((?:[0-9A-Fa-f]{1,4}(?::[0-9A-Fa-f]{1,4})*)?)::((?:[0-9A-Fa-f]{1,4}(?::[0-9A-Fa-f]{1,4})*)?))"
             Dim patternIPv6_ipv4Mapped As String = "(((?:[0-9A-Fa-f]{1,4}:){6,6})(25[0-5]|2[0-4]\d|[0-1]?\d?\d)(\.(25[0-5]|2[0-4]\d|[0-1]?\d?\d)){3})"
-            Dim patternIPv6_ipv4MappedLocal As String = "(((?:[0-9A-Fa-f]{1,4}(?::[0-9A-Fa-f]{1,4})*)?) ::((?:[0-9A-Fa-f]{1,4}:)*)(25[0-5]|2[0-4]\d|[0-1]?\d?\d)(\.(25[0-5]|2[0-4]\d|[0-1]?\d?\d)){3})"
+            Dim patternIPv6_ipv4MappedLocal As String = "(((?:[0-9A-Fa-f]{1,4}(?::[0-9A-Fa-f]{1,4})*)?)::((?:[0-9A-Fa-f]{1,4}:)*)(25[0-5]|2[0-4]\d|[0-1]?\d?\d)(\.(25[0-5]|2[0-4]\d|[0-1]?\d?\d)){3})"
             Dim patternHostname As String = "^(([a-zA-Z0-9]|[a-zA-Z0-9][a-zA-Z0-9\\-]*[a-zA-Z0-9])\\.)*([A-Za-z]|[A-Za-z][A-Za-z0-9\\-]*[A-Za-z0-9])$"
             Dim patternFQDN As String = "(?=^.{1,254}$)(^(?:(?!\d+\.|-)[a-zA-Z0-9_\-]{1,63}(?<!-)\.?)+(?:[a-zA-Z]{2,})$)"
 
-            Dim addressRegex As New Regex("(" + patternIPv4 + "|" + patternIPv6 + "|" + patternIPv6_ipv4Compatable + "|" + patternIPv6_ipv4Mapped + "|" + patternIPv6_ipv4MappedLocal + "|" + patternHostname + "|" + patternFQDN + ")")
+            ' Anchored, so the whole text must be one address or name.
+            Dim addressRegex As New Regex("^(" + patternIPv4 + "|" + patternIPv6 + "|" + patternIPv6_ipv4Compatable + "|" + patternIPv6_ipv4Mapped + "|" + patternIPv6_ipv4MappedLocal + "|" + patternHostname + "|" + patternFQDN + ")$")
             If Not addressRegex.IsMatch(IPAddress.Text) Then
                 MsgBox("Please supply a valid host name, fully qualified domain name, IPv4 or IPv6 address", MsgBoxStyle.Exclamation, "Syslog server setup failed")
                 e.Cancel = True
@@ -121,12 +132,6 @@ Public Class SyslogServerProperties
             If Not tmpsyslogserver Is Nothing AndAlso Not tmpsyslogserver Is currentServer Then
                 MsgBox("A syslog server with the name '" + Me.ServerName.Text + "' already exists!", MsgBoxStyle.Exclamation, "Syslog server rename error")
                 e.Cancel = True
-            Else ' the new name is valid so we save it
-                If currentServer IsNot Nothing Then
-                    ' The list entry is renamed as soon as this field passes validation, before OK
-                    ' is pressed, and Cancel does not undo it.
-                    currentServer.serverName = Me.ServerName.Text
-                End If
             End If
 
         End If

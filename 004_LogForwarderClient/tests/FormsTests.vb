@@ -49,6 +49,7 @@ Public Class FormsTests
     <InlineData("beta", "10.0.0.5", "514", "Syslog server rename error")>
     <InlineData("alpha", "not an address!", "514", "Syslog server setup failed")>
     <InlineData("alpha", "10.0.0.5", "0", "Syslog server setup failed")>
+    <InlineData("alpha", "256.1.1.1", "514", "Syslog server setup failed")>
     Public Sub SyslogServerDialogRefusesABadEntry(ByVal name As String, ByVal address As String, ByVal port As String, ByVal refusal As String)
         Dim window As Global.LogForwarderClient.LogForwarderClient = MainWindow
         window.appSettings.SyslogServers.Add(New SyslogServer("alpha"))
@@ -64,6 +65,32 @@ Public Class FormsTests
             Assert.Equal(refusal, OnModal(Sub() valid = dialog.ValidateChildren(), Sub(box) box.Close()))
             Assert.False(valid)
         End Using
+        window.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub CancelLeavesTheServerAsItWasWhateverTheFields()
+        Dim window As Global.LogForwarderClient.LogForwarderClient = MainWindow
+        window.Show()
+        window.appSettings.SyslogServers.Add(New SyslogServer("collector"))
+        window.SyslogServers.Items.Add("collector")
+        window.SyslogServers.SelectedIndex = 0
+        Dim refusal As String = "none"
+        OnModal(Sub() window.butEditServer.PerformClick(),
+                Sub(dialog)
+                    Dim properties As SyslogServerProperties = CType(dialog, SyslogServerProperties)
+                    properties.ServerName.Focus()
+                    properties.ServerName.Text = "renamed"
+                    properties.txtPort.Focus()
+                    properties.txtPort.Text = "0"
+                    ' As a mouse click does, the click first moves the focus to Cancel.
+                    refusal = OnModal(Sub() properties.cmdCancel.Focus(), Sub(box) box.Close())
+                    properties.cmdCancel.PerformClick()
+                End Sub)
+
+        Assert.Null(refusal)
+        Assert.Equal("collector", window.appSettings.SyslogServers(0).serverName)
+        Assert.Equal({"collector"}, window.SyslogServers.Items.Cast(Of String))
         window.Dispose()
     End Sub
 

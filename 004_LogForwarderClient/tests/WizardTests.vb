@@ -24,6 +24,9 @@ Public Class WizardTests
             Dim computers As EventLogSubscription = Subscription("Application", "Security")
             computers.computers.Add("web02")
             data.Add(computers, {1033, 4625})
+            Dim audits As EventLogSubscription = Subscription("Security")
+            audits.types.Add(8)
+            data.Add(audits, {4624, 4634})
             Return data
         End Get
     End Property
@@ -68,6 +71,43 @@ Public Class WizardTests
             Assert.Equal({"S-1-5-18"}, subs.users)
             Assert.Equal({"web01", "web02"}, subs.computers)
             Assert.Equal(16, subs.facility)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DropDownsListTheSourcesAndCategoriesOfTheChosenChannelsFromTheUiThread()
+        Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            Using wizard As LogForwarderWizard = ShowWizard(Subscription("Application", "Security"))
+                wizard.WizTabControl.SelectedTab = wizard.WizTabControl.Tabs(1)
+                ' Ticking a channel again reloads both trees; the second time they are on screen.
+                For pass As Integer = 1 To 2
+                    wizard.ChannelTree.Nodes(0).Nodes(2).CheckedState = CheckState.Unchecked
+                    wizard.ChannelTree.Nodes(0).Nodes(2).CheckedState = CheckState.Checked
+                    wizard.EventSources.PerformClick()
+                    Assert.True(WaitFor(Function() wizard.EventSources.Text = "<All Event Sources>"))
+                    wizard.TaskCategory.PerformClick()
+                    Assert.True(WaitFor(Function() wizard.TaskCategory.Text = "<All Task Categories>"))
+                Next
+
+                Assert.Equal({"Application Error", "Application Hang", "Microsoft-Windows-Security-Auditing", "MsiInstaller"},
+                             wizard.EventSourcesTree.Nodes(0).Nodes.Cast(Of UltraTreeNode).Select(Function(n) n.Key))
+                Assert.Equal({"0", "100", "101", "12544", "12545"},
+                             wizard.TaskCategoryTree.Nodes(0).Nodes.Cast(Of UltraTreeNode).Select(Function(n) n.Key))
+            End Using
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NextTakesChannelsWithNoFilterAsEveryEvent()
+        Using wizard As LogForwarderWizard = ShowWizard(Subscription("Application"))
+            wizard.WizTabControl.SelectedTab = wizard.WizTabControl.Tabs(1)
+            Dim caption As String = OnModal(Sub() wizard.butNext.PerformClick(), Sub(box) box.Close())
+
+            Assert.Null(caption)
+            Assert.Equal(2, wizard.WizTabControl.SelectedTab.Index)
         End Using
     End Sub
 
