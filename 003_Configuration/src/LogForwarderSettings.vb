@@ -91,9 +91,11 @@ Public Class LogForwarderSettings
             Dim tr As TextReader = New StreamReader(SettingsFilePath)
 
             Dim objSettings As New LogForwarderSettings
-            objSettings = CType(ls.Deserialize(tr), LogForwarderSettings)
-
-            tr.Close()
+            Try
+                objSettings = CType(ls.Deserialize(tr), LogForwarderSettings)
+            Finally
+                tr.Close()
+            End Try
 
             'update the XML to work with windows 2008
             Dim osv As OperatingSystem = Environment.OSVersion
