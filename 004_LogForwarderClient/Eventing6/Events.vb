@@ -9,13 +9,10 @@ Namespace Eventing6
     Public Enum QueryFlags
         EvtQueryChannelPath = &H1
         EvtQueryForwardDirection = &H100
-        ChannelNamePath = EvtQueryChannelPath
-        ForwardDirection = EvtQueryForwardDirection
     End Enum
 
     Public Enum RenderFlags
         EvtRenderEventXml = 1
-        [Event] = EvtRenderEventXml
     End Enum
 
     ''' <summary>

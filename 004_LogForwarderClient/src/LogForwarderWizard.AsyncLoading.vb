@@ -126,9 +126,9 @@ Partial Public Class LogForwarderWizard
                     Next
                 Loop
 
-                ' &H103 is ERROR_NO_MORE_ITEMS, which is the normal end of the enumeration. Only
-                ' other nonzero errors are reported.
-                If Marshal.GetLastWin32Error <> &H103 And Marshal.GetLastWin32Error() <> 0 Then
+                ' ERROR_NO_MORE_ITEMS is the normal end of the enumeration. Only other errors are
+                ' reported.
+                If Marshal.GetLastWin32Error <> ERROR_NO_MORE_ITEMS And Marshal.GetLastWin32Error() <> ERROR_SUCCESS Then
                     Dim lastError As New Win32Exception(Marshal.GetLastWin32Error)
                     MsgBox(String.Format("Failed to read next event. Error: {0}, {1}.", Marshal.GetLastWin32Error.ToString(), lastError.Message))
                 End If
@@ -196,9 +196,9 @@ Partial Public Class LogForwarderWizard
                     Next
                 Loop
 
-                ' &H103 is ERROR_NO_MORE_ITEMS, the normal end of the enumeration. Only other
-                ' nonzero errors are reported.
-                If Marshal.GetLastWin32Error <> &H103 And Marshal.GetLastWin32Error() <> 0 Then
+                ' ERROR_NO_MORE_ITEMS is the normal end of the enumeration. Only other errors are
+                ' reported.
+                If Marshal.GetLastWin32Error <> ERROR_NO_MORE_ITEMS And Marshal.GetLastWin32Error() <> ERROR_SUCCESS Then
                     Dim lastError As New Win32Exception(Marshal.GetLastWin32Error)
                     MsgBox(String.Format("Failed to read next event. Error: {0}, {1}.", Marshal.GetLastWin32Error.ToString(), lastError.Message))
                 End If

@@ -51,7 +51,7 @@ Partial Public Class LogForwarderWizard
             Dim query As String, queryOptions As QueryFlags
             query = "*"
             ' Records are read oldest to newest, treating each path as a channel name.
-            queryOptions = Eventing.Eventing6.QueryFlags.ForwardDirection + Eventing.Eventing6.QueryFlags.ChannelNamePath
+            queryOptions = Eventing.Eventing6.QueryFlags.EvtQueryForwardDirection Or Eventing.Eventing6.QueryFlags.EvtQueryChannelPath
 
             Dim doc As New XmlDocument()
 
@@ -95,7 +95,7 @@ Partial Public Class LogForwarderWizard
                         ' one.
                         Try
                             ' Render the event as XML.
-                            doc.LoadXml(RenderEventToXml(eventHandle, Eventing.Eventing6.RenderFlags.Event))
+                            doc.LoadXml(RenderEventToXml(eventHandle, Eventing.Eventing6.RenderFlags.EvtRenderEventXml))
 
                             Dim description As String, time As String, source As String, category As String,
                                 user As String, computer As String, eventName As String, keywords As String,
