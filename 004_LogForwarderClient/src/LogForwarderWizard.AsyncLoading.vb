@@ -585,8 +585,7 @@ Partial Public Class LogForwarderWizard
 
     Private Sub PreviewBackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles PreviewBackgroundWorker.RunWorkerCompleted
 
-        ' Static, so the last result table is kept between completions.
-        Static DT As New DataTable
+        Dim DT As DataTable
 
         ' A cancelled preview leaves the grid empty and the count at zero.
         If e.Cancelled Then
@@ -596,10 +595,9 @@ Partial Public Class LogForwarderWizard
             Try
                 Me.Preview.DataSource = e.Result
                 DT = CType(e.Result, DataTable)
-                Static i As Integer
                 ' Columns 0 to 7 are autosized and then widened by 5 pixels of padding. Column 8
                 ' is fixed at 600.
-                For i = 0 To 7 Step 1
+                For i As Integer = 0 To 7
                     Me.Preview.DisplayLayout.Bands(0).Columns(i).PerformAutoResize()
                     Me.Preview.DisplayLayout.Bands(0).Columns(i).Width += 5
                 Next i

@@ -61,10 +61,9 @@ Partial Public Class LogForwarderWizard
 
             ' Extract information from each event log record.
             For Each curChannel In channels
-                Dim path As String = curChannel
                 ' Zero means the query failed. The error is shown and this channel is skipped,
                 ' while the remaining channels are still read.
-                Dim rh As IntPtr = Eventing.Eventing6.Events.Query(IntPtr.Zero, path, query, queryOptions)
+                Dim rh As IntPtr = Eventing.Eventing6.Events.Query(IntPtr.Zero, curChannel, query, queryOptions)
                 If rh = IntPtr.Zero Then
                     ' If the query failed output the last error and return.
                     Dim oneEx As New System.ComponentModel.Win32Exception(Marshal.GetLastWin32Error())

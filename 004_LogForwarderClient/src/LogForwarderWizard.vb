@@ -1,4 +1,3 @@
-Imports Eventing
 Imports System.Security
 Imports Microsoft.Win32
 
