@@ -46,9 +46,8 @@ Public Class Setup_SQLCEDB
 
       If Not AdminPassword Is Nothing Then
         Dim cryptHandler As New SHA1CryptoServiceProvider
-        Dim toEncrypt As String = AdminPassword
         Dim ue As New UTF8Encoding
-        Dim ByteSourceText() As Byte = ue.GetBytes(toEncrypt)
+        Dim ByteSourceText() As Byte = ue.GetBytes(AdminPassword)
         Dim ByteHash() As Byte = cryptHandler.ComputeHash(ByteSourceText)
         passwordHash = Me.ToHexString(ByteHash)
       Else
@@ -99,8 +98,8 @@ Public Class Setup_SQLCEDB
           SQL = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = 'WebSettings'"
           cmd = New SqlCeCommand(SQL, cn)
           cmd.Transaction = tx
-          Dim BC As Integer = cmd.ExecuteScalar
-          If BC = 0 Then
+          Dim tableCount As Integer = cmd.ExecuteScalar
+          If tableCount = 0 Then
             SQL = "CREATE TABLE [WebSettings]([Name] nvarchar(255) not null, [Value] nvarchar(255))"
             cmd = New SqlCeCommand(SQL, cn)
             cmd.Transaction = tx
