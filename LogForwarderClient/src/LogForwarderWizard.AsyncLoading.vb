@@ -401,7 +401,7 @@ Partial Public Class LogForwarderWizard
                 ' The node key is the text itself, so a source found in two channels appears once.
                 Me.Invoke(New MethodInvoker(Sub()
                                                 If Not SelChanNodes.Nodes.Exists(v) Then
-                                                    Dim n As UltraTreeNode = SelChanNodes.Nodes.Add(v, v)
+                                                    SelChanNodes.Nodes.Add(v, v)
                                                 End If
                                             End Sub))
             Next
@@ -530,7 +530,7 @@ Partial Public Class LogForwarderWizard
                 ' once.
                 Me.Invoke(New MethodInvoker(Sub()
                                                 If Not SelChanNodes.Nodes.Exists(v) Then
-                                                    Dim n As UltraTreeNode = SelChanNodes.Nodes.Add(v, v)
+                                                    SelChanNodes.Nodes.Add(v, v)
                                                 End If
                                             End Sub))
 
