@@ -53,8 +53,8 @@ Public Class LogForwarderClient
                 Else
                     appSettings.SyslogServers(index) = dialog._syslogServer
                 End If
+                ShowLists()
             End If
-            ShowLists()
         End Using
     End Sub
 
